@@ -1,0 +1,59 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents TochkaK1 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK2 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK3 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK4 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK5 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK6 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK14 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK7 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK13 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK8 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK12 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK9 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK11 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK10 As System.Windows.Forms.Button
+    Friend WithEvents GroupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents LabelTEMP As System.Windows.Forms.Label
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents LabelADCNORM As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Tochka28 As System.Windows.Forms.Button
+    Friend WithEvents Tochka27 As System.Windows.Forms.Button
+    Friend WithEvents Tochka26 As System.Windows.Forms.Button
+    Friend WithEvents Tochka25 As System.Windows.Forms.Button
+    Friend WithEvents Tochka24 As System.Windows.Forms.Button
+    Friend WithEvents Tochka23 As System.Windows.Forms.Button
+    Friend WithEvents Tochka22 As System.Windows.Forms.Button
+    Friend WithEvents Tochka21 As System.Windows.Forms.Button
+    Friend WithEvents Tochka15 As System.Windows.Forms.Button
+    Friend WithEvents Tochka20 As System.Windows.Forms.Button
+    Friend WithEvents Tochka16 As System.Windows.Forms.Button
+    Friend WithEvents Tochka19 As System.Windows.Forms.Button
+    Friend WithEvents Tochka17 As System.Windows.Forms.Button
+    Friend WithEvents Tochka18 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK28 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK27 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK26 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK25 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK24 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK23 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK22 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK21 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK15 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK20 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK16 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK19 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK17 As System.Windows.Forms.Button
+    Friend WithEvents TochkaK18 As System.Windows.Forms.Button
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column2 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column7 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column4 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column5 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Column6 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents DataGridViewTextBoxColumn4 As System.Windows.Forms.DataGridViewTextBoxColumn
+
+End Class
