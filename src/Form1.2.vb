@@ -351,9 +351,6 @@ Partial Public Class Form1
                 SerialPort1.Parity = Parity.None
                 SerialPort1.StopBits = StopBits.One
                 SerialPort1.DataBits = 8
-                ' A threshold of 1 raises DataReceived for every byte, which byte-stuffed frames
-                ' of any length need.
-                SerialPort1.ReceivedBytesThreshold = 1
                 SerialPort1.Open()                                                                                                                                                                                      'Включение СОМ-порта
                 ' RTS is raised only after Open succeeds.
                 SerialPort1.RtsEnable = True

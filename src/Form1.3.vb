@@ -8,12 +8,6 @@ Partial Public Class Form1
     'DataFirmByte - Двоичное представление прошивки - адресная часть отсутствует, все блоки по 8192 байта
     'DataFirmAdr - Адреса и размеры блоков в DataFirmByte
     'CleanAdr - Адреса блоков для очистки
-    Dim DataWithin() As Byte
-    Dim DataRekviz2() As Byte
-    Dim Dataout() As Byte
-    Dim Datain() As Byte
-    Dim DataFirmBlok(,) As UInt16
-    Dim CleanAdr() As UInt16
 
     ''' <summary>
     ''' Reflected polynomial 0xA001, start value 0xFFFF and no final XOR, the CRC-16/MODBUS

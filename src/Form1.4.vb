@@ -5,12 +5,6 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Private DataRekviz3() As Byte
-    ''' <summary>
-    ''' Raw bytes from the port not yet cut into frames.
-    ''' </summary>
-    Private BufHard() As Byte
-
     ''' <summary>
     ''' Three steps driven by DCorr, one per reply from Timer3. First a command is sent, then the
     ''' reply is kept and a second command sent, then the date and checksum are stamped into the

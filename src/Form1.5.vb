@@ -1,9 +1,6 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Dim Ga As UInt16
-    Dim TOK As UInt16
-
     'Чтение реквизитов
     Private Sub TimerRekvizit_Tick(sender As System.Object, e As System.EventArgs) Handles TimerRekvizit.Tick
         ' TimerRekvizit, Timer4 and Timer5 all test the same two flags and share one link. Only

@@ -344,6 +344,55 @@ Partial Public Class Form1
     End Structure
 
     ''' <summary>
+    ''' One table of 15 points, 128 bytes: each array with the Short after it fills 16 values.
+    ''' </summary>
+    <StructLayout(LayoutKind.Sequential, Pack:=1)> _
+    Structure strNormP
+        <MarshalAsAttribute(UnmanagedType.ByValArray, SizeConst:=15)> _
+        Dim InT() As Short
+        Dim Pnt As Short
+        <MarshalAsAttribute(UnmanagedType.ByValArray, SizeConst:=15)> _
+        Dim Din() As Short
+        Dim R1 As Short
+        <MarshalAsAttribute(UnmanagedType.ByValArray, SizeConst:=15)> _
+        Dim Out() As Short
+        Dim R2 As Short
+        <MarshalAsAttribute(UnmanagedType.ByValArray, SizeConst:=15)> _
+        Dim Dout() As Short
+        Dim R3 As Short
+    End Structure
+
+    ''' <summary>
+    ''' The thermal table of 7 points, 64 bytes, laid out as strNormP.
+    ''' </summary>
+    <StructLayout(LayoutKind.Sequential, Pack:=1)> _
+    Structure strNormT
+        <MarshalAsAttribute(UnmanagedType.ByValArray, SizeConst:=7)> _
+        Dim InT() As Short
+        Dim Pnt As Short
+        <MarshalAsAttribute(UnmanagedType.ByValArray, SizeConst:=7)> _
+        Dim Din() As Short
+        Dim R1 As Short
+        <MarshalAsAttribute(UnmanagedType.ByValArray, SizeConst:=7)> _
+        Dim Out() As Short
+        Dim R2 As Short
+        <MarshalAsAttribute(UnmanagedType.ByValArray, SizeConst:=7)> _
+        Dim Dout() As Short
+        Dim R3 As Short
+    End Structure
+
+    ''' <summary>
+    ''' Packed to 4 bytes: Enable, R, Prot, Baud.
+    ''' </summary>
+    <StructLayout(LayoutKind.Sequential, Pack:=1)> _
+    Structure strDigit
+        Dim Enable As Byte
+        Dim R As Byte
+        Dim Prot As Byte
+        Dim Baud As Byte
+    End Structure
+
+    ''' <summary>
     ''' The byte layout is the order of these fields, with no padding between them. The nested
     ''' structures contribute their packed sizes.
     ''' </summary>
