@@ -438,6 +438,7 @@ Partial Public Class Form1
         SendParametrs2 = 0
         RedyToReadParametrs = 0
         RedyToReadParametrs2 = 0
+        ReadParametrs = 0
         DATA_ADC = 0
         DATA_ADC_NORM = 0
         DCorr = 0

@@ -157,7 +157,10 @@ Partial Public Class Form1
                 MsgBox("Ошибка пакета", MsgBoxStyle.Critical, "Внимание!")
             Else
                 SendByte(Dataout)
-                While Not (ReadyToReadBuf) : Threading.Thread.Sleep(50) : End While
+                ' This tick holds the form's thread, so the ReadyToRead timer cannot run: its
+                ' handler is called here until the next frame is cut, and that frame taken.
+                While Not (ReadyToReadBuf) : Threading.Thread.Sleep(50) : ReadyToRead_Tick(Nothing, Nothing) : End While
+                ReadyToReadBuf = False
                 Buffer()
             End If
 

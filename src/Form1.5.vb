@@ -334,9 +334,9 @@ Partial Public Class Form1
     Private Sub Head()
         With DataGridView2
             .Rows.Add()
-            ' One row plus eight copies gives nine rows, indexes 0 to 8, to match the headers
-            ' below.
-            .Rows.AddCopies(0, 8)
+            ' One row plus eight more gives nine rows, indexes 0 to 8, to match the headers
+            ' below. Mono does not repaint rows made by AddCopies once the grid is shown.
+            .Rows.Add(8)
             .RowHeadersWidthSizeMode = DataGridViewRowHeadersWidthSizeMode.AutoSizeToAllHeaders
             .SelectionMode = DataGridViewSelectionMode.CellSelect
             .Rows(0).HeaderCell.Value = "SW Ver."
