@@ -1,0 +1,35 @@
+' The start and the end of the program (jobs J1 and J11).
+Public Class StartTests
+    <Fact>
+    Public Sub StartFillsBothPointTablesFromTheFile()
+        ' Tarirovka.pts: n = 16, points 0.0 to 16.0 by 2; code = point / dT, mA = point + 4.
+        Using line As New Line(), form As Form1 = Start()
+            Assert.Equal("Отключено", Find(Of Label)(form, "Status").Text)
+            Assert.Equal(9, Find(Of DataGridView)(form, "DataGridView1").RowCount)
+            Assert.Equal(9, Find(Of DataGridView)(form, "DataGridView4").RowCount)
+            Assert.Equal({"2", "2,0", "0CB3", "6,000"}, {Cell(form, "DataGridView1", 0, 1), Cell(form, "DataGridView1", 3, 1), Cell(form, "DataGridView1", 4, 1), Cell(form, "DataGridView1", 5, 1)})
+            Assert.Equal({"16,0", "659A", "20,000"}, {Cell(form, "DataGridView1", 3, 8), Cell(form, "DataGridView1", 4, 8), Cell(form, "DataGridView1", 5, 8)})
+            Assert.Equal({"9", "16,0", "20,000"}, {Cell(form, "DataGridView4", 0, 8), Cell(form, "DataGridView4", 3, 8), Cell(form, "DataGridView4", 4, 8)})
+            Assert.Equal("Темпер.", CStr(Find(Of DataGridView)(form, "DataGridView2").Rows(8).HeaderCell.Value))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WithoutThePointFileTheProgramSaysSoAndEnds()
+        Using line As New Line(), program As Process = Run(NewFolder())
+            Process.Start("timeout", "30 xdotool search --sync --name ^OK$ mousemove --window %1 40 10 click 1").WaitForExit()
+            Assert.True(program.WaitForExit(20000))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExitFromTheMenuEndsTheProgram()
+        Dim folder As String = NewFolder()
+        File.Copy("Tarirovka.pts", Path.Combine(folder, "Tarirovka.pts"))
+        Using line As New Line(), program As Process = Run(folder)
+            OnWindow("mousemove --window %1 38 12 click 1 sleep 1 mousemove --window %1 58 36 click 1")
+            Assert.True(program.WaitForExit(20000))
+            Assert.Equal(0, program.ExitCode)
+        End Using
+    End Sub
+End Class
