@@ -12,9 +12,11 @@ if [ -z "$DISPLAY" ]; then
     export DISPLAY=:99
     sleep 1
 fi
-export LD_PRELOAD=$PWD/stubs/serial-pty.so LANG=ru_RU.UTF-8 MONO_IOMAP=all
+# The program and the tests run with the library preloaded, Russian number formats, and
+# backslash paths mapped.
+program_env="env LD_PRELOAD=$PWD/stubs/serial-pty.so LANG=ru_RU.UTF-8 MONO_IOMAP=all"
 if [ "$1" = test ]; then
-    exec dotnet test tests
+    exec $program_env dotnet test tests
 fi
 dotnet build src -nologo -v q
 dotnet build stubs/Sensor -nologo -v q
@@ -23,5 +25,5 @@ socat=$!
 while [ ! -e /tmp/sensor ] || [ ! -e /dev/ttyUSB0 ]; do sleep 0.1; done
 mono stubs/Sensor/bin/Debug/net48/Sensor.exe /tmp/sensor "$@" <&0 &
 sensor=$!
-(cd src/bin/Debug/net48 && mono part.exe)
+(cd src/bin/Debug/net48 && $program_env mono part.exe) || true
 kill $sensor $socat 2>/dev/null || true
