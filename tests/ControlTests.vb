@@ -45,18 +45,16 @@ Public Class ControlTests
 
     <Fact>
     Public Sub ALegacySensorStartsTheOlderProgramBesideThePointFileAndEnds()
-        Dim folder As String = NewFolder()
-        File.Copy("Tarirovka.pts", Path.Combine(folder, "Tarirovka.pts"))
         Dim unpacked As String = Path.Combine(Path.GetTempPath(), "Tarirovka")
         If Directory.Exists(unpacked) Then Directory.Delete(unpacked, True)
-        Using line As New Line(), program As Process = Run(folder)
+        Using line As New Line(), program As Process = Run(NewFolder(withPointFile:=True))
             line.Sensor.Legacy = True
             OnWindow("mousemove --window %1 70 60 click 1 key ctrl+a type " & Line.Port)
             OnWindow("mousemove --window %1 191 60 click 1")
             Assert.True(program.WaitForExit(30000))
             ' The older program's stand-in writes to the same output before it shows its message.
             Dim said As Task(Of String) = program.StandardOutput.ReadToEndAsync()
-            Process.Start("timeout", "30 xdotool search --sync --name ^OK$ mousemove --window %1 40 10 click 1").WaitForExit()
+            PressOK()
             Assert.True(said.Wait(20000))
             Assert.Contains("запущена из " & unpacked & vbNewLine & "Tarirovka.pts найден", said.Result)
             Assert.Equal(File.ReadAllText("Tarirovka.pts"), File.ReadAllText(Path.Combine(unpacked, "Tarirovka.pts")))

@@ -155,9 +155,15 @@ Public Module Screen
         Assert.Equal(0, tool.ExitCode)
     End Sub
 
-    Public Function NewFolder() As String
+    ''' <summary>Clicks OK on the message box of the program run as a process of its own.</summary>
+    Public Sub PressOK()
+        Process.Start("timeout", "30 xdotool search --sync --name ^OK$ mousemove --window %1 40 10 click 1").WaitForExit()
+    End Sub
+
+    Public Function NewFolder(Optional withPointFile As Boolean = False) As String
         Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
         Directory.CreateDirectory(folder)
+        If withPointFile Then File.Copy("Tarirovka.pts", Path.Combine(folder, "Tarirovka.pts"))
         Return folder
     End Function
 End Module

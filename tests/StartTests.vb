@@ -17,16 +17,14 @@ Public Class StartTests
     <Fact>
     Public Sub WithoutThePointFileTheProgramSaysSoAndEnds()
         Using line As New Line(), program As Process = Run(NewFolder())
-            Process.Start("timeout", "30 xdotool search --sync --name ^OK$ mousemove --window %1 40 10 click 1").WaitForExit()
+            PressOK()
             Assert.True(program.WaitForExit(20000))
         End Using
     End Sub
 
     <Fact>
     Public Sub ExitFromTheMenuEndsTheProgram()
-        Dim folder As String = NewFolder()
-        File.Copy("Tarirovka.pts", Path.Combine(folder, "Tarirovka.pts"))
-        Using line As New Line(), program As Process = Run(folder)
+        Using line As New Line(), program As Process = Run(NewFolder(withPointFile:=True))
             OnWindow("mousemove --window %1 38 12 click 1 sleep 1 mousemove --window %1 58 36 click 1")
             Assert.True(program.WaitForExit(20000))
             Assert.Equal(0, program.ExitCode)
