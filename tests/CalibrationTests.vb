@@ -83,7 +83,7 @@ Public Class CalibrationTests
             Dim factory As Byte() = form.GetByteStruc(Nothing)
             Dim crc As UShort = form.CRC16(factory.Take(510).ToArray())
             factory(510) = CByte(crc And &HFF) : factory(511) = CByte(crc >> 8)
-            line.Sensor.Memory(Sensor.Table + 510) = line.Sensor.Memory(Sensor.Table + 510) Xor CByte(&HFF)
+            line.Sensor.DestroyTable()
             Connect(form)
             Assert.Contains("Разрушена тарировочная таблица. Восстановить?", boxes.Texts)
             Assert.Equal(factory, line.Sensor.Memory.Skip(Sensor.Table).Take(512))

@@ -51,7 +51,7 @@ Public Class Sensor
     End Sub
 
     ''' <summary>CRC-16/MODBUS: reflected polynomial 0xA001, start 0xFFFF.</summary>
-    Public Function Crc16(address As Integer, length As Integer) As UShort
+    Private Function Crc16(address As Integer, length As Integer) As UShort
         Dim reg As Integer = &HFFFF
         For a As Integer = address To address + length - 1
             reg = reg Xor Memory(a)
@@ -61,6 +61,11 @@ Public Class Sensor
         Next
         Return CUShort(reg)
     End Function
+
+    ''' <summary>Spoils the table's CRC16, as a destroyed table reads.</summary>
+    Public Sub DestroyTable()
+        Memory(Table + 510) = Memory(Table + 510) Xor CByte(&HFF)
+    End Sub
 
     Public Function TableIsRight() As Boolean
         Return Crc16(Table, 510) = BitConverter.ToUInt16(Memory, Table + 510)
@@ -190,7 +195,7 @@ Module Program
         Dim sensor As New Sensor()
         For i As Integer = 1 To args.Length - 1
             Select Case args(i)
-                Case "--destroyed-table" : sensor.Memory(Sensor.Table + 510) = sensor.Memory(Sensor.Table + 510) Xor CByte(&HFF)
+                Case "--destroyed-table" : sensor.DestroyTable()
                 Case "--fault" : i += 1 : sensor.Fault = Convert.ToByte(args(i), 16)
                 Case "--legacy" : sensor.Legacy = True
             End Select
