@@ -48,7 +48,7 @@ Partial Public Class Form1
     'Инициализация структуры
     Private Sub InitSRTUC()                                                                                                                                                                                                         'Инициализация структуры для записи и чтения
         ' NormMain has three entries of 15 points. Entry 0 is set up here and copied to the other
-        ' two.
+        ' two, each with arrays of its own (see the end).
         STRUC.NormMain = New strNormP(2) {}
         STRUC.NormMain(0).InT = New Short() {0, &H7FFF, 0, 0, 0, 0, 0, 0, 0, 0, _
             0, 0, 0, 0, 0}
@@ -97,9 +97,11 @@ Partial Public Class Form1
         ReDim STRUCread.NormMain(2)
         ReDim STRUCwrite.NormMain(2)
         ReDim STRUCtmp.NormMain(2)
-        ' The write and temp copies start equal to the defaults.
-        STRUCwrite = STRUC
-        STRUCtmp = STRUC
+        ' The write and temp copies start equal to the defaults. A structure copy shares its
+        ' arrays, so each copy is made through the byte image and gets arrays of its own.
+        STRUC = GetStrucByte(GetByteStruc(STRUC))
+        STRUCwrite = GetStrucByte(GetByteStruc(STRUC))
+        STRUCtmp = GetStrucByte(GetByteStruc(STRUC))
     End Sub
 
     Public Function GetByteStruc(ByVal STRUCin As strData) As Byte()
@@ -115,7 +117,7 @@ Partial Public Class Form1
             Dim Pnt As IntPtr
             Size = Marshal.SizeOf(GetType(strData))
             Pnt = Marshal.AllocHGlobal(Size)
-            Marshal.StructureToPtr(STRUCwrite, Pnt, True)
+            Marshal.StructureToPtr(STRUCin, Pnt, True)
             Marshal.Copy(Pnt, STRUCOutT, 0, Size)
             Marshal.FreeHGlobal(Pnt)
             Return STRUCOutT
@@ -123,8 +125,8 @@ Partial Public Class Form1
         End Try
     End Function
     Public Function GetStrucByte(ByVal GetByte As Byte()) As strData
+        Dim Pnt As IntPtr
         Try
-            Dim Pnt As IntPtr
             Pnt = Marshal.AllocHGlobal(512)
             ' The input must hold at least 511 bytes. Otherwise the copy throws and the default
             ' strData is returned.
@@ -132,10 +134,11 @@ Partial Public Class Form1
             Dim StrucTmp As New strData
             StrucTmp.NormMain = New strNormP(2) {}
             StrucTmp = Marshal.PtrToStructure(Pnt, GetType(strData))
-            Marshal.FreeHGlobal(Pnt)
             Return StrucTmp
         Catch
 
+        Finally
+            Marshal.FreeHGlobal(Pnt)
         End Try
     End Function
 

@@ -81,17 +81,19 @@ Partial Public Class Form1
             ' Each segment gets a fixed 8192-byte row. A longer segment throws here and the Catch
             ' reports it as a damaged file.
             ReDim DataFirmByte((DataFirmAdr.Length / 2) - 1, 8192 * 1 - 1)
-            For ii = 0 To (DataFirmAdr.Length / 2) - 1
-                For iii = 0 To CShort(((strArray(ii).Length - 4) / 2)) - 1
-                    If Convert.ToUInt16(Strings.Left(strArray(ii), 4), 16) = DataFirmAdr(0, blockIndex) Then
-                        DataFirmByte(ii, iii) = Convert.ToByte(Mid(strArray(ii), 5 + ((iii) * 2), 2), 16)
-                    End If
-                Next
-                blockIndex += 1
+            ' Segments outside the allowed ranges have no column in DataFirmAdr, so blockIndex
+            ' counts only the kept ones.
+            For ii = 0 To strArray.Length - 1
+                If blockIndex < DataFirmAdr.Length / 2 AndAlso Convert.ToUInt16(Strings.Left(strArray(ii), 4), 16) = DataFirmAdr(0, blockIndex) Then
+                    For iii = 0 To CShort(((strArray(ii).Length - 4) / 2)) - 1
+                        DataFirmByte(blockIndex, iii) = Convert.ToByte(Mid(strArray(ii), 5 + ((iii) * 2), 2), 16)
+                    Next
+                    blockIndex += 1
+                End If
             Next
             For kk = 0 To (DataFirmAdr.Length / 2) - 1
                 If (&H10C0 > DataFirmAdr(0, kk) And DataFirmAdr(0, kk) > &HFFF) Then
-                    For iiii As UInteger = 0 To CUInt(DataFirmAdr(1, kk) / 64) - 1
+                    For iiii As UInteger = 0 To CUInt(Math.Ceiling(DataFirmAdr(1, kk) / 64)) - 1
                         If DataFirmAdr(0, kk) + (iiii * 64) < &H10C0 Then
                             ' The area below 0x10C0 is erased per 64-byte segment, and only
                             ' segments that start below 0x10C0 are listed.
@@ -101,7 +103,8 @@ Partial Public Class Form1
                     Next
                 End If
                 If (&HFC00 > DataFirmAdr(0, kk) And DataFirmAdr(0, kk) > &HDFFF) = True Then
-                    If pageIndex = CleanAdr.Length Then
+                    ' A block past the page listed last starts the count again from its own page.
+                    If DataFirmAdr(0, kk) >= (pageIndex * &H200) + &HE000 Then
                         pageIndex = ((DataFirmAdr(0, kk)) - &HE000) \ &H200
                     End If
                     ' A page is taken only when the block starts inside it and its last byte lies
@@ -295,10 +298,10 @@ Partial Public Class Form1
         k = 0
         StatusRead = 2
         StatusRekvizit = 5
-        ' The 512 bytes read are parsed once, and STRUCwrite starts from the values read from the
-        ' device.
+        ' The 512 bytes read are parsed into each copy, so STRUCwrite starts from the values read
+        ' from the device with arrays of its own: a structure copy would share STRUCread's.
         STRUCread = GetStrucByte(DataWithin)
-        STRUCwrite = STRUCread
+        STRUCwrite = GetStrucByte(DataWithin)
         ReDim Dataout(1 - 1)
 
         Dataout(0) = 7

@@ -31,7 +31,8 @@ Partial Public Class Form1
             Dim indexdt As Integer = TextData.IndexOf("dc=") + 3
             Dim indextm As Integer = TextData.IndexOf("dt=") + 3
             Dim secondMas = System.Text.Encoding.Default.GetBytes(Format(DateTime.Now, "dd.MM.yy"))
-            If (indexdt = 0) Or (indextm = 0) Then
+            ' IndexOf gives -1 for a missing key, so its position becomes 2.
+            If (indexdt < 3) Or (indextm < 3) Then
                 'ошибка заполнения
                 DataRekviz3(0) = &H64 ' d
                 DataRekviz3(1) = &H63 ' c
@@ -40,7 +41,7 @@ Partial Public Class Form1
                 DataRekviz3(9) = &H64 ' d
                 DataRekviz3(10) = &H74 ' t
                 DataRekviz3(11) = &H3D '=
-                indexdt = 12
+                indextm = 12
             End If
             ' ParametrsWrite = 1 stamps the date after "dc=", otherwise after "dt=". The date is
             ' eight characters: two digits each for day, month and year, with dots between.
@@ -158,8 +159,11 @@ Partial Public Class Form1
             Else
                 SendByte(Dataout)
                 ' This tick holds the form's thread, so the ReadyToRead timer cannot run: its
-                ' handler is called here until the next frame is cut, and that frame taken.
-                While Not (ReadyToReadBuf) : Threading.Thread.Sleep(50) : ReadyToRead_Tick(Nothing, Nothing) : End While
+                ' handler is called here until the next frame is cut, and that frame taken. A
+                ' frame that has not come within a second, or a port that closed meanwhile, leaves
+                ' the bad frame in Buf, so it counts as one more bad packet.
+                Dim waitUntil As Date = Date.Now.AddSeconds(1)
+                While Not (ReadyToReadBuf) And SerialPort1.IsOpen And Date.Now < waitUntil : Threading.Thread.Sleep(50) : ReadyToRead_Tick(Nothing, Nothing) : End While
                 ReadyToReadBuf = False
                 Buffer()
             End If
@@ -291,7 +295,7 @@ CheckRegular: If ReadyToReadBuf And (RedyToReadParametrs = &H0) And Not OLD Then
                                     StatOff()
                                     Timer1.Enabled = False
                                 Case &H7
-                                    StatusErr = &H6
+                                    StatusErr = &H7
                                     MsgBox("Аппаратная ошибка: Неисправен чип ЦАП", MsgBoxStyle.Critical, "Внимание!")
                                     StatOff()
                                     Timer1.Enabled = False
@@ -640,7 +644,6 @@ CheckRegular: If ReadyToReadBuf And (RedyToReadParametrs = &H0) And Not OLD Then
             ' frame and the first C1 ends it.
             If ((BufHard.Length <> 0) And (Not ReadyToReadBuf)) Then
                 Dim byte1 As Byte = &HC0 : Dim byte2 As Byte = &HC1
-                Dim indexlast As Integer = Array.IndexOf(BufHard, byte2)
                 Dim indexfirst As Integer = Array.IndexOf(BufHard, byte1)
                 If (indexfirst > 0) Then
                     For i As Integer = 0 To (BufHard.Length - 1 - indexfirst)
@@ -648,13 +651,14 @@ CheckRegular: If ReadyToReadBuf And (RedyToReadParametrs = &H0) And Not OLD Then
                     Next
                     ReDim Preserve BufHard(BufHard.Length - 1 - indexfirst)
                 End If
+                ' The end marker is looked for once the bytes before C0 are dropped, so a C1 left
+                ' from a partial frame goes with them. Without a C0 the bytes wait for one.
+                Dim indexlast As Integer = Array.IndexOf(BufHard, byte2)
 
-                If (indexlast < 2) Then Exit Sub
+                If (indexlast < 2) Or (indexfirst < 0) Then Exit Sub
 
-                ' indexlast was taken before the leading bytes were dropped, so it is shifted by
-                ' the same amount. With BufHard = xx C0 12 34 C1 the indexes are 1 and 4, Buf gets
-                ' the four bytes C0 12 34 C1, and anything after C1 moves to the front of BufHard.
-                indexlast = indexlast - indexfirst
+                ' With BufHard = xx C0 12 34 C1, Buf gets the four bytes C0 12 34 C1, and anything
+                ' after C1 moves to the front of BufHard.
                 ReDim Buf(indexlast)
 
                 For i As Integer = 0 To indexlast

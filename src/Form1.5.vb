@@ -42,7 +42,7 @@ Partial Public Class Form1
                                             Dataout(2) = &H10 ' length
                                             SendByte(Dataout)
                                         Else
-                                            With DataGridView1
+                                            With DataGridView2
                                                 .Item(0, 0).Value = "----"
                                                 .Item(0, 1).Value = "----"
                                                 .Item(0, 2).Value = "----"
@@ -176,8 +176,9 @@ Partial Public Class Form1
                     End Select
                     Exit Sub
 1:
-                    ' Reached from state 6 or StatusErr 3. Sa and Ga are kept for Timer5 to write
-                    ' back. The reply to &H36 is handled in state 7.
+                    ' Reached from state 6 or StatusErr 3, on the reply to the &H32 that Timer1 sent.
+                    ' Sa and Ga are kept for Timer5 to write back. The reply to &H36 is handled in
+                    ' state 7.
                     StatusErr = 0
                     StatusRekvizit = 7
                     Sa = BitConverter.ToInt16(Datain, 0) 'S
@@ -371,10 +372,10 @@ Partial Public Class Form1
             Dim idx As Integer
 
             For line As Integer = 0 To lines.Length - 1
-                ' Lines starting with ";" are comments. Every other line, including a blank one,
-                ' takes a slot in parts. A third such line overflows the two-element array and
-                ' ends in the Catch.
-                If Not lines(line).StartsWith(";") Then
+                ' Lines starting with ";" are comments, and blank lines, such as the one after a
+                ' final newline, are skipped. Every other line takes a slot in parts. A third such
+                ' line overflows the two-element array and ends in the Catch.
+                If Not lines(line).StartsWith(";") And lines(line).Trim() <> "" Then
                     parts(idx) = lines(line)
                     idx += 1
                 End If
@@ -382,14 +383,15 @@ Partial Public Class Form1
             parts(0) = parts(0).Replace(" ", "")
             parts(0) = parts(0).Replace("n", "")
             parts(0) = parts(0).Replace("=", "")
-            ' The first line has the form "n = value". After this step "n = 12.5" becomes "12,5",
-            ' which Convert.ToDecimal parses with the current culture's separator.
-            parts(0) = parts(0).Replace(".", ",")
+            ' The first line has the form "n = value". After this step "n = 12.5" becomes "12,5"
+            ' under a culture whose decimal separator is a comma, which Convert.ToDecimal parses
+            ' with the current culture.
+            parts(0) = parts(0).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
             parts(1) = parts(1).Replace(" ", "")
             parts(1) = parts(1).Replace("p", "")
             parts(1) = parts(1).Replace("=", "")
-            ' Points are separated by commas. Each point's "." is turned into "," only after this
-            ' split.
+            ' Points are separated by commas. Each point's "." is turned into the culture's
+            ' separator only after this split.
             ss = parts(1).Split(","c)
             ' NTochek is a Byte, so more than 255 points throws.
             NTochek = ss.Length
@@ -402,7 +404,7 @@ Partial Public Class Form1
                 With DataGridView1
                     .Rows.Add()
                     .Item(0, i).Value = i + 1
-                    ss(i) = ss(i).Replace(".", ",")
+                    ss(i) = ss(i).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
                     .Item(3, i).Value = Format(Convert.ToDecimal(ss(i)), "0.0")
                     ' Uses the rounded text already in column 3. With n = 16, S0 = 1, a point of
                     ' 10.0 gives 10 / 0.0006151575 ≈ 16256, written as "3F80". A result outside 0
@@ -415,7 +417,7 @@ Partial Public Class Form1
                 With DataGridView4
                     .Rows.Add()
                     .Item(0, i).Value = i + 1
-                    ss(i) = ss(i).Replace(".", ",")
+                    ss(i) = ss(i).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
                     .Item(3, i).Value = Format(Convert.ToDecimal(ss(i)), "0.0")
                     ' Reads DataGridView1's column 3, so that row must be filled first in the same
                     ' pass.
@@ -524,7 +526,7 @@ Partial Public Class Form1
                 Case 0
                     SendParametrs2 = 1
                     ReDim Dataout(4)
-                    ' Sa and Ga hold what the device returned for &H36, so this writes those
+                    ' Sa and Ga hold what the device returned for &H32, so this writes those
                     ' values back unchanged.
                     tmp2 = BitConverter.GetBytes(Sa)
                     Dataout(0) = &H33

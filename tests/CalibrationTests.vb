@@ -44,6 +44,13 @@ Public Class CalibrationTests
             Assert.True(line.Sensor.TableIsRight())
             Assert.Contains("dt=" & today & ";", Text.Encoding.ASCII.GetString(line.Sensor.Memory, &H1080, 62))
             Assert.Equal(&H89, line.Sensor.Mode)
+
+            ' A details block without "dt=" gets the key back at its fixed place, the date after it.
+            Text.Encoding.ASCII.GetBytes("xx").CopyTo(line.Sensor.Memory, &H1080 + 12)
+            line.Sensor.Adc = 4321
+            WaitFor(Function() Cell(form, "DataGridView2", 0, 7) = "4321", 60)
+            Click(form, "Button17")
+            WaitFor(Function() Text.Encoding.ASCII.GetString(line.Sensor.Memory, &H1080, 20) = "dc=20.03.dt=" & today, 60)
         End Using
     End Sub
 
@@ -80,7 +87,7 @@ Public Class CalibrationTests
     Public Sub ADestroyedTableIsRestoredFromTheFactoryTable()
         Using line As New Line(), boxes As New Boxes(), form As Form1 = Start()
             ' The factory table is the image of the defaults set at the start, with its CRC16.
-            Dim factory As Byte() = form.GetByteStruc(Nothing)
+            Dim factory As Byte() = form.GetByteStruc(GetType(Form1).GetField("STRUC", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form))
             Dim crc As UShort = form.CRC16(factory.Take(510).ToArray())
             factory(510) = CByte(crc And &HFF) : factory(511) = CByte(crc >> 8)
             line.Sensor.DestroyTable()

@@ -24,6 +24,13 @@ Public Class LinkTests
             Assert.Equal("Связь", Find(Of Button)(form, "btnConnect").Text)
             Assert.True(Find(Of ComboBox)(form, "cmbPort").Enabled)
             Assert.All(Enumerable.Range(0, 9), Sub(row) Assert.Null(Cell(form, "DataGridView2", 0, row)))
+
+            ' Details of another kind (tr other than 2) show as dashes; the point numbers stay.
+            Text.Encoding.ASCII.GetBytes("#tr=1;").CopyTo(line.Sensor.Memory, &HFFC0)
+            Click(form, "btnConnect")
+            WaitFor(Function() Cell(form, "DataGridView2", 0, 8) = "----")
+            Assert.All(Enumerable.Range(0, 9), Sub(row) Assert.Equal("----", Cell(form, "DataGridView2", 0, row)))
+            Assert.Equal("9", Cell(form, "DataGridView1", 0, 8))
         End Using
     End Sub
 
@@ -44,19 +51,22 @@ Public Class LinkTests
 
     <Fact>
     Public Sub RepliesAreUnescapedAndChecked()
-        Using line As New Line(), form As Form1 = Start()
+        Using line As New Line(), boxes As New Boxes(), form As Form1 = Start()
             ' The checksum makes the sum of the bytes a multiple of 0x100.
             Assert.Equal(&HF9, form.CRC({&H7}))
             Assert.Equal(&H24, form.CRC({&H1D, &HC0, &HFF}))
             Assert.Equal(0, form.CRC({&H80, &H80}))
             ' Connecting reads 0xFFC0, whose C0 the program escapes as DB DC.
             Connect(form)
+            ' The tail of a partial frame, C1 included, before a reply (a reading of 13000) is dropped.
+            line.Replies.Enqueue({&H12, &H34, &HC1, &HC0, &H0, &HC8, &H32, &H6, &HC1})
             ' Readings whose reply holds C0 and C1, or DB and C1, in the data, or whose checksum
             ' is C0, DB or C1, arrive escaped and are read back whole.
             For Each reading As Short In {&H65C0S, &HC1DBS, &HC1C0S, 64S, 63S}
                 line.Sensor.Adc = reading
                 WaitFor(Function() Cell(form, "DataGridView2", 0, 7) = CStr(reading))
             Next
+            Assert.Empty(boxes.Texts)
         End Using
     End Sub
 
@@ -66,6 +76,12 @@ Public Class LinkTests
         Using line As New Line(), boxes As New Boxes(), form As Form1 = Start()
             line.Replies.Enqueue(wrong)
             Connect(form)
+            Assert.Empty(boxes.Texts)
+
+            ' A resend that gets no answer counts as one more bad reply, and the next resend goes on.
+            line.Replies.Enqueue(wrong) : line.Replies.Enqueue({})
+            line.Sensor.Adc = 777
+            WaitFor(Function() Cell(form, "DataGridView2", 0, 7) = "777")
             Assert.Empty(boxes.Texts)
 
             line.Replies.Enqueue(wrong) : line.Replies.Enqueue(wrong) : line.Replies.Enqueue(wrong)

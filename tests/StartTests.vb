@@ -12,6 +12,21 @@ Public Class StartTests
             Assert.Equal({"9", "16,0", "20,000"}, {Cell(form, "DataGridView4", 0, 8), Cell(form, "DataGridView4", 3, 8), Cell(form, "DataGridView4", 4, 8)})
             Assert.Equal("Темпер.", CStr(Find(Of DataGridView)(form, "DataGridView2").Rows(8).HeaderCell.Value))
         End Using
+
+        ' The same file ending with a newline, read where the decimal separator is a point.
+        Dim folder As String = NewFolder()
+        File.WriteAllText(Path.Combine(folder, "Tarirovka.pts"), File.ReadAllText("Tarirovka.pts") & vbLf)
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+        Try
+            ' A file read as damaged shows its message and ends the test run.
+            Using line As New Line(), boxes As New Boxes(), form As Form1 = Start(folder)
+                Assert.Equal(9, Find(Of DataGridView)(form, "DataGridView1").RowCount)
+                Assert.Equal({"2.0", "0CB3", "6.000"}, {Cell(form, "DataGridView1", 3, 1), Cell(form, "DataGridView1", 4, 1), Cell(form, "DataGridView1", 5, 1)})
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     <Fact>
