@@ -99,9 +99,10 @@ Partial Public Class Form1
         ReDim STRUCtmp.NormMain(2)
         ' The write and temp copies start equal to the defaults. A structure copy shares its
         ' arrays, so each copy is made through the byte image and gets arrays of its own.
-        STRUC = GetStrucByte(GetByteStruc(STRUC))
-        STRUCwrite = GetStrucByte(GetByteStruc(STRUC))
-        STRUCtmp = GetStrucByte(GetByteStruc(STRUC))
+        Dim image As Byte() = GetByteStruc(STRUC)
+        STRUC = GetStrucByte(image)
+        STRUCwrite = GetStrucByte(image)
+        STRUCtmp = GetStrucByte(image)
     End Sub
 
     Public Function GetByteStruc(ByVal STRUCin As strData) As Byte()

@@ -370,6 +370,7 @@ Partial Public Class Form1
             Dim lines As String() = File.Split(ControlChars.Lf)
             Dim parts(1), ss() As String
             Dim idx As Integer
+            Dim separator As String = Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator
 
             For line As Integer = 0 To lines.Length - 1
                 ' Lines starting with ";" are comments, and blank lines, such as the one after a
@@ -386,7 +387,7 @@ Partial Public Class Form1
             ' The first line has the form "n = value". After this step "n = 12.5" becomes "12,5"
             ' under a culture whose decimal separator is a comma, which Convert.ToDecimal parses
             ' with the current culture.
-            parts(0) = parts(0).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+            parts(0) = parts(0).Replace(".", separator)
             parts(1) = parts(1).Replace(" ", "")
             parts(1) = parts(1).Replace("p", "")
             parts(1) = parts(1).Replace("=", "")
@@ -404,7 +405,7 @@ Partial Public Class Form1
                 With DataGridView1
                     .Rows.Add()
                     .Item(0, i).Value = i + 1
-                    ss(i) = ss(i).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+                    ss(i) = ss(i).Replace(".", separator)
                     .Item(3, i).Value = Format(Convert.ToDecimal(ss(i)), "0.0")
                     ' Uses the rounded text already in column 3. With n = 16, S0 = 1, a point of
                     ' 10.0 gives 10 / 0.0006151575 ≈ 16256, written as "3F80". A result outside 0
@@ -417,7 +418,7 @@ Partial Public Class Form1
                 With DataGridView4
                     .Rows.Add()
                     .Item(0, i).Value = i + 1
-                    ss(i) = ss(i).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+                    ss(i) = ss(i).Replace(".", separator)
                     .Item(3, i).Value = Format(Convert.ToDecimal(ss(i)), "0.0")
                     ' Reads DataGridView1's column 3, so that row must be filled first in the same
                     ' pass.
