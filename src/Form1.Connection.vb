@@ -37,7 +37,7 @@ Partial Public Class Form1
         Status.Text = "Отключено"
         ' Settings must be initialised before the tables are filled and before any packet is
         ' built.
-        InitSRTUC()    'Инициализация структуры
+        InitSTRUC()    'Инициализация структуры
         Head()     'Заполняем заголовки таблиц
         Tabl()     'Заполняем столбцы в табличках номерами
         ReDim Dataout(0)
@@ -46,7 +46,7 @@ Partial Public Class Form1
     End Sub
 
     'Инициализация структуры
-    Private Sub InitSRTUC()                                                                                                                                                                                                         'Инициализация структуры для записи и чтения
+    Private Sub InitSTRUC()                                                                                                                                                                                                         'Инициализация структуры для записи и чтения
         ' NormMain has three entries of 15 points. Entry 0 is set up here and copied to the other
         ' two, each with arrays of its own (see the end).
         STRUC.NormMain = New strNormP(2) {}
@@ -213,7 +213,7 @@ Partial Public Class Form1
     End Sub
 
     'Номер порта
-    Private Sub cmbPort_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbPort.Click                                                                                  'Обновление списка ком-портов при открытии
+    Private Sub cmbPort_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbPort.Click                                                                                  'Обновление списка ком-портов при открытии
         Try
             ' This handler runs on Click, so the list is rebuilt each time the box is opened.
             myPort = IO.Ports.SerialPort.GetPortNames()
@@ -424,7 +424,7 @@ Partial Public Class Form1
         KnopoTab()
         ' Restores the default settings, so values read from the device are lost after
         ' disconnecting.
-        InitSRTUC()
+        InitSTRUC()
         RadioButton1.Checked = True
         Status.Text = "Отключено"
         statusColor.BackColor = Color.Red

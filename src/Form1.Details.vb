@@ -13,9 +13,9 @@ Partial Public Class Form1
                 If Not CheckBox1.Checked Then
                     Select Case StatusErr
                         Case 2, 4
-                            GoTo 2
+                            GoTo RekvizitDone
                         Case 3
-                            GoTo 1
+                            GoTo KeepSaGa
                         Case Else
                             Select Case StatusRekvizit
                                 Case 0
@@ -165,17 +165,17 @@ Partial Public Class Form1
                                     Timer1.Enabled = True
                                     TimerRekvizit.Enabled = False
                                 Case 6
-                                    GoTo 1
+                                    GoTo KeepSaGa
                                 Case 7
                                     ' Both values are little-endian. S is signed, G is unsigned.
                                     S = BitConverter.ToInt16(Datain, 0)
                                     G = Datain(2) Or Datain(3) * 256
-                                    GoTo 2
+                                    GoTo RekvizitDone
                                 Case Else
                             End Select
                     End Select
                     Exit Sub
-1:
+KeepSaGa:
                     ' Reached from state 6 or StatusErr 3, on the reply to the &H32 that Timer1 sent.
                     ' Sa and Ga are kept for Timer5 to write back. The reply to &H36 is handled in
                     ' state 7.
@@ -187,7 +187,7 @@ Partial Public Class Form1
                     Dataout(0) = &H36 'S, G
                     SendByte(Dataout)
                     Exit Sub
-2:
+RekvizitDone:
                     ' Reached from state 7 or StatusErr 2 or 4. It ends the requisites read and
                     ' enables the panel again.
                     StatusRekvizit = 0
@@ -210,7 +210,7 @@ Partial Public Class Form1
                 Else
                     Select Case StatusErr
                         Case 1, 2, 3
-                            GoTo 3
+                            GoTo RekvizitDoneControl
                         Case Else
                             Select Case StatusRekvizit
                                 Case 0
@@ -280,12 +280,12 @@ Partial Public Class Form1
                                             .Item(0, 6).Value = rekvizitin(FindElement(rekvizitin, "dt=")).Remove(0, 3)
                                         End With
                                     End If
-                                    GoTo 3
+                                    GoTo RekvizitDoneControl
                                 Case Else
                             End Select
                     End Select
                     Exit Sub
-3:
+RekvizitDoneControl:
                     ' Leaves RedyToReadParametrs at 1 so Timer6 starts requesting readings at
                     ' once. No parameters are sent in this mode.
                     StatusErr = 0
@@ -313,7 +313,7 @@ Partial Public Class Form1
         Dataout(0) = &HF
         SendByte(Dataout)
     End Sub
-    Private Sub Status_Chang(sender As System.Object, e As System.EventArgs) Handles statusColor.BackColorChanged
+    Private Sub statusColor_BackColorChanged(sender As System.Object, e As System.EventArgs) Handles statusColor.BackColorChanged
         If statusColor.BackColor = Color.Green Then
             Status.Text = "Подключено."
             ' StatusCod is updated only after an &H7 command. Reply bytes other than 1, &H81 and
