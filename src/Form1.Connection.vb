@@ -312,10 +312,9 @@ Partial Public Class Form1
         ' columns 1 to 64. tmp counts the blocks.
         For j As Integer = 0 To CInt(DataFirmAdr.Length / 2 - 1)
             If DataFirmAdr(1, j) = &H40 Then
-                DataFirmBlok(tmp, 0) = CUShort(DataFirmAdr(0, j))
+                DataFirmBlok(tmp, 0) = DataFirmAdr(0, j)
                 For j1 = 0 To 63
-                    DataFirmBlok(CUInt(tmp), 1 + j1) = CByte(DataFirmByte(j, j1))
-                    DataFirmBlok(CUInt(tmp), 0) = CUShort(DataFirmAdr(0, j))
+                    DataFirmBlok(tmp, 1 + j1) = DataFirmByte(j, j1)
                 Next
                 tmp += 1
             Else
@@ -323,7 +322,7 @@ Partial Public Class Form1
                 ' bytes at 0x8000 give blocks at 0x8000, 0x8040, 0x8080 and 0x80C0.
                 For j1 = 0 To CInt(DataFirmAdr(1, j) / 64 - 1)
                     For j2 = 0 To 63
-                        DataFirmBlok(tmp, 1 + j2) = CByte(DataFirmByte(j, j2 + j1 * 64))
+                        DataFirmBlok(tmp, 1 + j2) = DataFirmByte(j, j2 + j1 * 64)
                     Next j2
                     DataFirmBlok(tmp, 0) = CUShort(DataFirmAdr(0, j) + j1 * 64)
                     tmp += 1
@@ -520,11 +519,11 @@ Partial Public Class Form1
         For j As Integer = 0 To Data.Length - 1
             ' Reducing mod 0x100 on every step keeps the sum below 0x100, so data of any length
             ' cannot overflow it.
-            sum = CUInt((sum + CInt(Data(j))) Mod &H100)
+            sum = CUInt((sum + Data(j)) Mod &H100)
         Next j
         ' A zero sum needs this branch only for clarity, since (0x100 - 0) Mod 0x100 is also 0.
-        If sum = CInt(CByte(0)) Then
-            Return CByte(0)
+        If sum = 0 Then
+            Return 0
         Else
             Return CByte((&H100 - sum) Mod &H100)
         End If

@@ -216,7 +216,6 @@ RekvizitDone:
                                 Case 0
 
                                     'Обнаружение новой записи
-                                    Dim Rek As String = System.Text.Encoding.Default.GetString(Datain)
                                     Dim parts() As String
                                     Dim rs As String = System.Text.Encoding.Default.GetString(Datain)
                                     parts = rs.Split(";"c)
@@ -239,7 +238,6 @@ RekvizitDone:
                                         TimerRekvizit.Enabled = False
                                     End If
                                 Case 1
-                                    Dim Rek As String = System.Text.Encoding.Default.GetString(Datain)
                                     Dim parts() As String
                                     Dim Rs As String = System.Text.Encoding.Default.GetString(Datain)
                                     parts = Rs.Split(";"c)
@@ -256,7 +254,6 @@ RekvizitDone:
                                 Case 2
                                     ' Reset first so the next read starts from record 0 again.
                                     drNow = 0
-                                    Dim Rek As String = System.Text.Encoding.Default.GetString(Datain)
                                     Dim parts() As String
                                     Dim Rs As String = System.Text.Encoding.Default.GetString(Datain)
                                     parts = Rs.Split(";"c)
@@ -476,8 +473,8 @@ RekvizitDoneControl:
     End Sub
 
     Private Sub TokManual_KeyDown(sender As Object, e As KeyEventArgs)
-        ' Enter (13) is suppressed so the control does not act on it.
-        If e.KeyCode = 13 Then
+        ' Enter is suppressed so the control does not act on it.
+        If e.KeyCode = Keys.Enter Then
             e.SuppressKeyPress = True
         End If
     End Sub
@@ -520,7 +517,7 @@ RekvizitDoneControl:
     End Sub
 
     Private Sub Timer5_Tick(sender As System.Object, e As System.EventArgs) Handles Timer5.Tick
-        Dim tmp1, tmp2 As [Byte]()
+        Dim tmp1, tmp2 As Byte()
         If ReadyToReadBuf And RedyToReadParametrs = 0 Then
             ReadyToReadBuf = False
             Select Case SendParametrs2
@@ -574,7 +571,7 @@ RekvizitDoneControl:
                         ' 215 give 200 + 7.5 = 207.5, stored as 208. The value is in tenths of a
                         ' degree, so 208 shows as 20.8°C with the current culture's decimal
                         ' separator.
-                        DATA_TEMP += 0.5 * CShort((BitConverter.ToInt16(Datain, 0) - DATA_TEMP))
+                        DATA_TEMP += 0.5 * (BitConverter.ToInt16(Datain, 0) - DATA_TEMP)
                         DataGridView2.Item(0, 8).Value = Format(DATA_TEMP / 10, "0.0") + "°C"
                 End Select
                 ' When RedyToReadParametrs2 is 1, polling stops after this reply. The flag goes to
@@ -592,7 +589,7 @@ RekvizitDoneControl:
                         DATA_ADC_NORM = BitConverter.ToInt16(Datain, 0)
                         LabelADCNORM.Text = DATA_ADC_NORM
                     Case 1
-                        DATA_TEMP += 0.5 * CShort((BitConverter.ToInt16(Datain, 0) - DATA_TEMP))
+                        DATA_TEMP += 0.5 * (BitConverter.ToInt16(Datain, 0) - DATA_TEMP)
                         LabelTEMP.Text = Format(DATA_TEMP / 10, "0.0") + "°C"
                 End Select
                 If RedyToReadParametrs2 = 1 Then

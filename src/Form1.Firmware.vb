@@ -42,7 +42,7 @@ Partial Public Class Form1
         Dim fmwr As String = OpenFileDialog1.FileName
         Firmware = My.Computer.FileSystem.ReadAllText(fmwr) 'Загрузка содержимого файла в строку. 
         Firmware = Firmware.Replace(" ", "")
-        strArray = Firmware.Split(New Char() {ChrW(&H40)}) 'Разбивка содержимого файла на строки. Разделитель "@"
+        strArray = Firmware.Split("@"c) 'Разбивка содержимого файла на строки. Разделитель "@"
         For i As Integer = 0 To strArray.Length - 1 'Удаление символов "q" из конца строк.
             strArray(i) = strArray(i).Replace(vbCrLf, "")
             strArray(i) = strArray(i).Replace("q", "")
@@ -80,7 +80,7 @@ Partial Public Class Form1
             Next
             ' Each segment gets a fixed 8192-byte row. A longer segment throws here and the Catch
             ' reports it as a damaged file.
-            ReDim DataFirmByte((DataFirmAdr.Length / 2) - 1, 8192 * 1 - 1)
+            ReDim DataFirmByte((DataFirmAdr.Length / 2) - 1, 8192 - 1)
             ' Segments outside the allowed ranges have no column in DataFirmAdr, so blockIndex
             ' counts only the kept ones.
             For ii = 0 To strArray.Length - 1
@@ -151,11 +151,11 @@ Partial Public Class Form1
                 Dim DataString3 As String = Encoding.Default.GetString(DataBlok)
                 ' Each of the first three 64-byte blocks is split on ";" and the text after the
                 ' last ";" is dropped.
-                Dim DataArry() As String = DataString.Split(New Char() {ChrW(&H3B)})
+                Dim DataArry() As String = DataString.Split(";"c)
                 ReDim Preserve DataArry(DataArry.Length - 2)
-                Dim DataArry2() As String = DataString2.Split(New Char() {ChrW(&H3B)})
+                Dim DataArry2() As String = DataString2.Split(";"c)
                 ReDim Preserve DataArry2(DataArry2.Length - 2)
-                Dim DataArry3() As String = DataString3.Split(New Char() {ChrW(&H3B)})
+                Dim DataArry3() As String = DataString3.Split(";"c)
                 ReDim Preserve DataArry3(DataArry3.Length - 2)
                 Dim DataArryAll() As String
                 DataArryAll = DataArry
@@ -182,7 +182,7 @@ Partial Public Class Form1
     Sub SaveFile(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveFileDialog1.FileOk
         nameFirmSave = SaveFileDialog1.FileName
         StatusRead = 0
-        ReDim Data(8448 * 1 - 1)
+        ReDim Data(8448 - 1)
         k = 0
         TimeFirm = 0
         Timer4.Enabled = True

@@ -398,8 +398,7 @@ Partial Public Class Form1
         End If
         RedyToReadParametrs2 = 1
         StatusCodGo = &H81
-        ' Assigning 1 to a Boolean property sets it to True.
-        Timer1.Enabled = 1
+        Timer1.Enabled = True
     End Sub
     ''' <summary>
     ''' This runs the same start sequence as Button17, but with ParametrsWrite 3 and without the
@@ -416,7 +415,7 @@ Partial Public Class Form1
         End If
         RedyToReadParametrs2 = 1
         StatusCodGo = &H81
-        Timer1.Enabled = 1
+        Timer1.Enabled = True
     End Sub
     Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
         ' Switching is ignored while the status indicator is red.

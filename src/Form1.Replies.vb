@@ -420,7 +420,6 @@ CheckRegular: If ReadyToReadBuf And (RedyToReadParametrs = &H0) And Not OLD Then
                             StatusErr = &H0
                             ReDim Dataout(1)
                             Dataout(0) = &H0
-                            Dataout(0) = &H0
                             SendByte(Dataout)
                             Timer1.Enabled = False
                             TimerRekvizit.Enabled = True
@@ -684,9 +683,9 @@ CheckRegular: If ReadyToReadBuf And (RedyToReadParametrs = &H0) And Not OLD Then
 
     Private Sub StopProg_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StopProg.Tick
         ' Once TimeFirm passes 200, the connection is marked off and the user is asked to retry.
-        If (TimeFirm > (200 \ 1)) Then
+        If (TimeFirm > 200) Then
             StatOff()
-            MsgBox("Превышен интервал ожидания!" + Chr(13) + Chr(10) + "Попробуйте ещё раз!",
+            MsgBox("Превышен интервал ожидания!" + vbCrLf + "Попробуйте ещё раз!",
                    MsgBoxStyle.Critical, "Ошибка обновления!")
         End If
     End Sub
