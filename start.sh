@@ -25,5 +25,5 @@ socat=$!
 while [ ! -e /tmp/sensor ] || [ ! -e /dev/ttyUSB0 ]; do sleep 0.1; done
 mono stubs/Sensor/bin/Debug/net48/Sensor.exe /tmp/sensor "$@" <&0 &
 sensor=$!
-(cd src/bin/Debug/net48 && $program_env mono part.exe) || true
+(cd src/bin/Debug/net48 && $program_env mono Градуировка.exe) || true
 kill $sensor $socat 2>/dev/null || true

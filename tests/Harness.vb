@@ -144,7 +144,7 @@ Public Module Screen
 
     ''' <summary>The program started as a process of its own in folder, for the jobs that end it.</summary>
     Public Function Run(folder As String) As Process
-        Return Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "part.exe") & """") With {
+        Return Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Градуировка.exe") & """") With {
             .WorkingDirectory = folder, .UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
     End Function
 
