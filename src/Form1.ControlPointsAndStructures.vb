@@ -299,9 +299,9 @@ Partial Public Class Form1
                     ' Row i is the row that was just added, because the grid was cleared above.
                     ' Without that clear, the writes would land in the old rows.
                     .Rows.Add() : .Item(0, i).Value = i + 1
-                    ' CUShort makes the hex text show the raw 16-bit pattern, without a sign.
-                    .Item(1, i).Value = CUShort(STRUCread.NormMain(0).InT(i)).ToString("X4")
-                    .Item(4, i).Value = CUShort(STRUCread.NormMain(0).Out(i)).ToString("X4")
+                    ' "X4" on a Short shows the raw 16-bit pattern, without a sign: -3000 gives "F448".
+                    .Item(1, i).Value = STRUCread.NormMain(0).InT(i).ToString("X4")
+                    .Item(4, i).Value = STRUCread.NormMain(0).Out(i).ToString("X4")
                     ' Converts the stored output code back to mA. Example: Out = 3200 hex (12800)
                     ' gives 12800 × 0.0006151575 + 4 = "11.874".
                     .Item(5, i).Value = Format(STRUCread.NormMain(0).Out(i) * SHAG + 4.0F, "0.000")

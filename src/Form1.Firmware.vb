@@ -344,11 +344,12 @@ Partial Public Class Form1
             For i As Integer = 0 To NTochek - 1
                 ' An empty second column uses the first value alone. Otherwise the two hex
                 ' readings are averaged, e.g. "10" and "20" give (16 + 32) / 2 = 24, with halves
-                ' rounded to even.
+                ' rounded to even. The sum is an Integer, as two Shorts add up to a Short and
+                ' readings whose sum passes 32767 would overflow it.
                 If DataGridView1.Item(2, i).Value = Nothing Then
                     STRUCwrite.NormMain(0).InT(i) = Convert.ToInt16(DataGridView1.Item(1, i).Value, 16)
                 Else
-                    STRUCwrite.NormMain(0).InT(i) = (Convert.ToInt16(DataGridView1.Item(1, i).Value, 16) + Convert.ToInt16(DataGridView1.Item(2, i).Value, 16)) / 2
+                    STRUCwrite.NormMain(0).InT(i) = (CInt(Convert.ToInt16(DataGridView1.Item(1, i).Value, 16)) + Convert.ToInt16(DataGridView1.Item(2, i).Value, 16)) / 2
                 End If
             Next
             ' Din(i) is the step to the next point. This needs NTochek >= 2, and the last step
@@ -358,13 +359,13 @@ Partial Public Class Form1
                     If DataGridView1.Item(2, i + 1).Value = Nothing Then
                         STRUCwrite.NormMain(0).Din(i) = Convert.ToInt16(DataGridView1.Item(1, i + 1).Value, 16) - Convert.ToInt16(DataGridView1.Item(1, i).Value, 16)
                     Else
-                        STRUCwrite.NormMain(0).Din(i) = CShort((Convert.ToInt16(DataGridView1.Item(1, i + 1).Value, 16) + Convert.ToInt16(DataGridView1.Item(2, i + 1).Value, 16)) / 2) - Convert.ToInt16(DataGridView1.Item(1, i).Value, 16)
+                        STRUCwrite.NormMain(0).Din(i) = CShort((CInt(Convert.ToInt16(DataGridView1.Item(1, i + 1).Value, 16)) + Convert.ToInt16(DataGridView1.Item(2, i + 1).Value, 16)) / 2) - Convert.ToInt16(DataGridView1.Item(1, i).Value, 16)
                     End If
                 Else
                     If DataGridView1.Item(2, i + 1).Value = Nothing Then
-                        STRUCwrite.NormMain(0).Din(i) = Convert.ToInt16(DataGridView1.Item(1, i + 1).Value, 16) - CShort((Convert.ToInt16(DataGridView1.Item(1, i).Value, 16) + Convert.ToInt16(DataGridView1.Item(2, i).Value, 16)) / 2)
+                        STRUCwrite.NormMain(0).Din(i) = Convert.ToInt16(DataGridView1.Item(1, i + 1).Value, 16) - CShort((CInt(Convert.ToInt16(DataGridView1.Item(1, i).Value, 16)) + Convert.ToInt16(DataGridView1.Item(2, i).Value, 16)) / 2)
                     Else
-                        STRUCwrite.NormMain(0).Din(i) = CShort((Convert.ToInt16(DataGridView1.Item(1, i + 1).Value, 16) + Convert.ToInt16(DataGridView1.Item(2, i + 1).Value, 16)) / 2) - CShort((Convert.ToInt16(DataGridView1.Item(1, i).Value, 16) + Convert.ToInt16(DataGridView1.Item(2, i).Value, 16)) / 2)
+                        STRUCwrite.NormMain(0).Din(i) = CShort((CInt(Convert.ToInt16(DataGridView1.Item(1, i + 1).Value, 16)) + Convert.ToInt16(DataGridView1.Item(2, i + 1).Value, 16)) / 2) - CShort((CInt(Convert.ToInt16(DataGridView1.Item(1, i).Value, 16)) + Convert.ToInt16(DataGridView1.Item(2, i).Value, 16)) / 2)
                     End If
                 End If
             Next

@@ -15,9 +15,9 @@ Public Class CalibrationTests
 
     <Fact>
     Public Sub TakenPointsAreWrittenToTheSensorWithTodaysDate()
-        ' Three points: 0, 8 and 16 mA above 4 mA, codes 0000, 32CD and 659A.
+        ' Four points: 0, 8, 12 and 16 mA above 4 mA, codes 0000, 32CD, 4C33 and 659A.
         Dim folder As String = NewFolder()
-        File.WriteAllText(Path.Combine(folder, "Tarirovka.pts"), "; три точки" & vbLf & "n = 16" & vbLf & "p = 0.0, 8.0, 16.0")
+        File.WriteAllText(Path.Combine(folder, "Tarirovka.pts"), "; четыре точки" & vbLf & "n = 16" & vbLf & "p = 0.0, 8.0, 12.0, 16.0")
         Using line As New Line(), form As Form1 = Start(folder)
             Connect(form)
             Take(form, line, "Tochka0", &HC0)
@@ -25,22 +25,25 @@ Public Class CalibrationTests
             Click(form, "Tochka1")
             Assert.Equal("", Find(Of Button)(form, "Tochka1").Text)
             Take(form, line, "Tochka1", 13000)
-            Take(form, line, "Tochka2", &H65C1)
+            Take(form, line, "Tochka2", &H4C30)
+            Take(form, line, "Tochka3", &H65C1)
+            ' The top point of the reverse pass: its two readings add up past 32767.
+            Take(form, line, "Tochka26", &H4C3A)
             Take(form, line, "Tochka27", 13011)
             Take(form, line, "Tochka28", &HDB)
-            Assert.Equal({"00C0", "32C8", "65C1"}, Enumerable.Range(0, 3).Select(Function(row) Cell(form, "DataGridView1", 1, row)))
-            Assert.Equal({"00DB", "32D3", Nothing}, Enumerable.Range(0, 3).Select(Function(row) Cell(form, "DataGridView1", 2, row)))
+            Assert.Equal({"00C0", "32C8", "4C30", "65C1"}, Enumerable.Range(0, 4).Select(Function(row) Cell(form, "DataGridView1", 1, row)))
+            Assert.Equal({"00DB", "32D3", "4C3A", Nothing}, Enumerable.Range(0, 4).Select(Function(row) Cell(form, "DataGridView1", 2, row)))
             Assert.Equal("✔", Find(Of Button)(form, "Tochka28").Text)
 
             Click(form, "Button17")
             Dim today As String = Format(Date.Now, "dd.MM.yy")
             WaitFor(Function() Cell(form, "DataGridView2", 0, 6) = today AndAlso Find(Of Label)(form, "Label1").Text = "Статус: 0.0", 60)
             ' Both passes averaged, halves to even; the steps to the next point, the last repeated.
-            Assert.Equal(New Short() {206, 13006, &H65C1}, Table(line.Sensor, 0, 3))
-            Assert.Equal(2S, Table(line.Sensor, 30, 1)(0))
-            Assert.Equal(New Short() {12800, 13043, 13043}, Table(line.Sensor, 32, 3))
-            Assert.Equal(New Short() {0, &H32CD, &H659A}, Table(line.Sensor, 64, 3))
-            Assert.Equal(New Short() {&H32CD, &H32CD, &H32CD}, Table(line.Sensor, 96, 3))
+            Assert.Equal(New Short() {206, 13006, 19509, &H65C1}, Table(line.Sensor, 0, 4))
+            Assert.Equal(3S, Table(line.Sensor, 30, 1)(0))
+            Assert.Equal(New Short() {12800, 6503, 6540, 6540}, Table(line.Sensor, 32, 4))
+            Assert.Equal(New Short() {0, &H32CD, &H4C33, &H659A}, Table(line.Sensor, 64, 4))
+            Assert.Equal(New Short() {&H32CD, 6502, 6503, 6503}, Table(line.Sensor, 96, 4))
             Assert.True(line.Sensor.TableIsRight())
             Assert.Contains("dt=" & today & ";", Text.Encoding.ASCII.GetString(line.Sensor.Memory, &H1080, 62))
             Assert.Equal(&H89, line.Sensor.Mode)
@@ -71,10 +74,13 @@ Public Class CalibrationTests
     <Fact>
     Public Sub TheStoredTableIsShownAndTheFileTableComesBack()
         Using line As New Line(), form As Form1 = Start()
+            ' A first reading below zero, -3000, with the table's CRC16 made anew.
+            BitConverter.GetBytes(-3000S).CopyTo(line.Sensor.Memory, Sensor.Table)
+            BitConverter.GetBytes(form.CRC16(line.Sensor.Memory.Skip(Sensor.Table).Take(510).ToArray())).CopyTo(line.Sensor.Memory, Sensor.Table + 510)
             Connect(form)
             Find(Of RadioButton)(form, "RadioButton2").Checked = True
             Assert.Equal(2, Find(Of DataGridView)(form, "DataGridView1").RowCount)
-            Assert.Equal({"0064", "0000", "4,000"}, {Cell(form, "DataGridView1", 1, 0), Cell(form, "DataGridView1", 4, 0), Cell(form, "DataGridView1", 5, 0)})
+            Assert.Equal({"F448", "0000", "4,000"}, {Cell(form, "DataGridView1", 1, 0), Cell(form, "DataGridView1", 4, 0), Cell(form, "DataGridView1", 5, 0)})
             Assert.Equal({"65F4", "659A", "20,000"}, {Cell(form, "DataGridView1", 1, 1), Cell(form, "DataGridView1", 4, 1), Cell(form, "DataGridView1", 5, 1)})
 
             Find(Of RadioButton)(form, "RadioButton1").Checked = True
